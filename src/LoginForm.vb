@@ -5,12 +5,12 @@ Public Class LoginForm
         Dim username As String = UsernameTextBox.Text
         Dim password As String = PasswordTextBox.Text
 
-        If (username = "scott" And password = "tiger") Then
+        If (username = My.Settings.Username And password = My.Settings.Password) Then
             ' Hiding, not closing, keeps this form alive behind the main window.
             Me.Hide()
             PelreVanForm.Show()
         Else
-            errorMessage.Text = "Login/Password (scott/tiger) not correct."
+            errorMessage.Text = "Login/Password not correct."
             ' Both fields clear on any failure, so the name must be retyped too.
             UsernameTextBox.Text = ""
             PasswordTextBox.Text = ""

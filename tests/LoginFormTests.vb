@@ -33,13 +33,24 @@ Public Class LoginFormTests
             form.Dispose()
             MainWindow()?.Dispose()
         End Try
+        ' The account comes from the settings, so a changed password is the one that signs in.
+        Dim settings = DirectCast(GetType(LoginForm).Assembly.GetType("RALSARO.My.MySettings").GetProperty("Default").GetValue(Nothing), Configuration.ApplicationSettingsBase)
+        settings("Password") = "lion"
+        Dim changed = SignIn("scott", "lion")
+        Try
+            Assert.False(changed.Visible)
+        Finally
+            settings("Password") = "tiger"
+            changed.Dispose()
+            MainWindow()?.Dispose()
+        End Try
     End Sub
 
     <Fact>
     Public Sub WrongOrEmptyCredentialsAreRefusedAndCleared()
         For Each attempt In {({"bob", "tiger"}), ({"scott", "lion"}), ({"", ""})}
             Using form = SignIn(attempt(0), attempt(1))
-                Assert.Equal("Login/Password (scott/tiger) not correct.", form.Controls("errorMessage").Text)
+                Assert.Equal("Login/Password not correct.", form.Controls("errorMessage").Text)
                 Assert.Equal("", form.Controls("UsernameTextBox").Text)
                 Assert.Equal("", form.Controls("PasswordTextBox").Text)
                 Assert.True(form.Visible)
